@@ -374,7 +374,7 @@ Public Class Form1
 
         ' here we play
         '-------------------------------------------
-        Dim s As String() = TextToSpeech.Split(ControlChars.Cr)
+        Dim s As String() = TextToSpeech.Split(ControlChars.Lf)
         Dim t As String
         Dim ts As String()
         For n As Integer = 0 To s.Length - 1
@@ -721,8 +721,8 @@ Public Class Form1
         Confidence = 0.6
         ReDim SR_Words(-1)     ' Clear all words
 
-        ' Splitting on CR leaves the LF, and ReplaceMultipleSpacesAndTrim turns it into a space.
-        Dim aLines As String() = txt_ValidWords.Text.Split(ControlChars.Cr)
+        ' Splitting on LF leaves the CR of a CR LF end, and ReplaceMultipleSpacesAndTrim turns it into a space.
+        Dim aLines As String() = txt_ValidWords.Text.Split(ControlChars.Lf)
         Dim Line As String
         Dim aParam() As String
         Dim w As SR_Word
@@ -936,7 +936,7 @@ Public Class Form1
                             Next
                         End If
                 End Select
-                ' lineIndex is the index among CR-split lines, which matches the line number in
+                ' lineIndex is the index among LF-split lines, which matches the line number in
                 ' the text box.
                 TextBox_SelectLine(txt_ValidWords, w.lineIndex)
                 Exit For
