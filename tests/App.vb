@@ -41,6 +41,7 @@ Friend Class App
     ''' <summary>
     ''' Writes the word file, the speech file and the settings (the lines given override the
     ''' defaults; Nothing keeps the settings file), clears the slots and shows the window.
+    ''' Recognition does not pause while the program speaks, so that no line heard is lost.
     ''' </summary>
     Friend Sub New(words As String, speech As String, Optional settings As String = "")
         For i As Integer = 0 To Pribevel.Slots.SlotCount - 1
@@ -49,7 +50,7 @@ Friend Class App
         File.WriteAllText(ProgramFile("RecogWords.txt"), words)
         File.WriteAllText(ProgramFile("SpeechText.txt"), speech)
         If settings IsNot Nothing Then
-            File.WriteAllText(ProgramFile(IniFileName), "RecogTextFile=RecogWords.txt" & vbLf & "SpeechTextFile=SpeechText.txt" & vbLf & settings)
+            File.WriteAllText(ProgramFile(IniFileName), "RecogTextFile=RecogWords.txt" & vbLf & "SpeechTextFile=SpeechText.txt" & vbLf & "StopRecognition=False" & vbLf & settings)
         End If
         _saidBefore = Said(0).Length
         Dim shown As New ManualResetEventSlim

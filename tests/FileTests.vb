@@ -125,7 +125,7 @@ Public Class FileTests
             Assert.Equal(1, app.Ui(Function() app.Form.GetVoiceIndex()))
             Assert.Equal(Form1.SayTypes.SayOneWord, app.Ui(Function() app.Form.SayType))
             Assert.False(app.Ui(Function() app.Form.Running))
-            Assert.False(app.Ui(Function() app.Form.StopRecognition))
+            Assert.True(app.Ui(Function() app.Form.StopRecognition))
             Assert.Equal("kept 1", app.Ui(Function() app.Form.txt_ValidWords.Text))
         End Using
     End Sub

@@ -90,7 +90,7 @@ Public Class WindowTests
 
     <Fact>
     Sub StopRecog_Toggles()
-        Using app As New App("", "")
+        Using app As New App("", "", "StopRecognition=True")
             Assert.Equal(Color.Orange, app.Ui(Function() app.Form.btn_StopRecog.BackColor))
             app.Click("btn_StopRecog")
             Assert.False(app.Ui(Function() app.Form.StopRecognition))
