@@ -75,16 +75,10 @@ Module Module_SaveLoad
         File.WriteAllText(ProgramFile(RecogTextFile), Form1.txt_ValidWords.Text)
     End Sub
     Friend Sub RecogLoad()
-        Dim name As String = AskFileName(New OpenFileDialog, RecogTextFile)
-        If name = "" Then Exit Sub
-        RecogTextFile = name
-        ReadRecogFile()
+        If AskFileName(New OpenFileDialog, RecogTextFile) Then ReadRecogFile()
     End Sub
     Friend Sub RecogSave()
-        Dim name As String = AskFileName(New SaveFileDialog, RecogTextFile)
-        If name = "" Then Exit Sub
-        RecogTextFile = name
-        SaveRecogFile()
+        If AskFileName(New SaveFileDialog, RecogTextFile) Then SaveRecogFile()
     End Sub
 
 #End Region
@@ -98,16 +92,10 @@ Module Module_SaveLoad
         File.WriteAllText(ProgramFile(SpeechTextFile), Form1.txt_TTS.Text)
     End Sub
     Friend Sub SpeechLoad()
-        Dim name As String = AskFileName(New OpenFileDialog, SpeechTextFile)
-        If name = "" Then Exit Sub
-        SpeechTextFile = name
-        ReadSpeechFile()
+        If AskFileName(New OpenFileDialog, SpeechTextFile) Then ReadSpeechFile()
     End Sub
     Friend Sub SpeechSave()
-        Dim name As String = AskFileName(New SaveFileDialog, SpeechTextFile)
-        If name = "" Then Exit Sub
-        SpeechTextFile = name
-        SaveSpeechFile()
+        If AskFileName(New SaveFileDialog, SpeechTextFile) Then SaveSpeechFile()
     End Sub
 
 #End Region
@@ -121,15 +109,16 @@ Module Module_SaveLoad
     End Function
 
     ''' <summary>
-    ''' Shows the dialog for .txt files, starting at the given file. Returns the chosen file, or ""
-    ''' on Cancel.
+    ''' Shows the dialog for .txt files, starting at the given file. OK sets name to the chosen
+    ''' file and returns True; Cancel changes nothing.
     ''' </summary>
-    Private Function AskFileName(dialog As FileDialog, name As String) As String
+    Private Function AskFileName(dialog As FileDialog, ByRef name As String) As Boolean
         dialog.Filter = "Text files (*.txt)|*.txt"
         dialog.InitialDirectory = Path.GetDirectoryName(ProgramFile(name))
         dialog.FileName = Path.GetFileName(name)
-        If dialog.ShowDialog() <> DialogResult.OK Then Return ""
-        Return dialog.FileName
+        If dialog.ShowDialog() <> DialogResult.OK Then Return False
+        name = dialog.FileName
+        Return True
     End Function
 
 End Module

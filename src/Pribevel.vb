@@ -19,7 +19,7 @@ Module Pribevel
     Friend Class Slots
         ' Slot N is the Single at byte N * 4 of the file.
         Friend Const SlotCount As Integer = 1000
-        Friend Shared ReadOnly SlotsFile As String = Path.Combine(Path.GetTempPath(), "Pribevel_Slots.bin")
+        Private Shared ReadOnly SlotsFile As String = Path.Combine(Path.GetTempPath(), "Pribevel_Slots.bin")
         Private Shared ReadOnly View As MemoryMappedViewAccessor =
             MemoryMappedFile.CreateFromFile(SlotsFile, FileMode.OpenOrCreate, Nothing, SlotCount * 4).CreateViewAccessor()
 
