@@ -356,18 +356,17 @@ Public Class Form1
 #Region " TTS Speak and Play "
 
     Public Sub Speak(ByVal [text] As String)
+        ' A call that arrives while speech is playing is dropped, not queued. The check is made
+        ' here, on the UI thread, so TextToSpeech is not replaced while it is being spoken.
+        If PlayerIsPlaying Then
+            Exit Sub
+        End If
+        PlayerIsPlaying = True
         TextToSpeech = [text]
         PlayThread = New Thread(New ThreadStart(AddressOf PlayThreadFunction))
         PlayThread.Start()
     End Sub
     Private Sub PlayThreadFunction()
-        ' A call that arrives while speech is playing is dropped, not queued, and TextToSpeech has
-        ' already been overwritten.
-        If PlayerIsPlaying Then
-            Exit Sub
-        End If
-        PlayerIsPlaying = True
-
         ' Because when TTS speaks, it also hears itself, 
         ' before speaking we have to stop SR recognize
         If StopRecognition Then RecognizePause()
@@ -460,7 +459,8 @@ Public Class Form1
                 ' grammar with it.
                 _strCulture = list_TTSVoices.SelectedItems(0).SubItems(1).Text
                 StartSREngine()        ' note that here also SR is reset
-            Catch
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "Message from LanvaFen", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
         End If
     End Sub
@@ -593,6 +593,7 @@ Public Class Form1
             ParseSrLines()
             SRTextChanged = False
             If SayType >= SayTypes.SayOneWord Then
+                StartSREngine()
                 SayValidWords()
             Else
                 StartSREngine()
@@ -643,6 +644,7 @@ Public Class Form1
             ' Dismiss the Speech Recognizer instance 
             _sre.RecognizeAsyncCancel()
             _sre.RecognizeAsyncStop()
+            _sre.Dispose()
         End If
 
         ' Create a new SpeechRecognitionEngine instance, with Default microphone.
@@ -785,7 +787,7 @@ Public Class Form1
                             ' load Cmd and params  or  Value
                             Select Case aParam(1).ToLower
                                 Case "load", "loadtts"
-                                    w.cmd = aParam(1).ToLower
+                                    If aParam.Length > 2 Then w.cmd = aParam(1).ToLower
                                     ' One parameter per field after the command. For example "menu
                                     ' load b.txt" gives cmdParams = {"b.txt"}.
                                     ReDim w.cmdParams(aParam.Length - 3)

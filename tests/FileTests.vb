@@ -75,6 +75,14 @@ Public Class FileTests
             app.Hear("maybe")
             Assert.True(App.WaitFor(Function() Pribevel.Slots.ReadSlot_NoNan(1) = 3))
             Assert.Equal("maybe 3", app.Ui(Function() app.Form.txt_ValidWords.SelectedText))
+
+            ' With Say one word, leaving the changed list restarts recognition as well.
+            app.Click("btn_SayType")
+            app.Mouse(app.Form.txt_ValidWords, "MouseClick")
+            app.Ui(Sub() app.Form.txt_ValidWords.Text = "yes 5")
+            app.Mouse(app.Form.txt_ValidWords, "MouseLeave")
+            app.Hear("yes")
+            Assert.True(App.WaitFor(Function() Pribevel.Slots.ReadSlot_NoNan(1) = 5))
         End Using
     End Sub
 

@@ -24,6 +24,14 @@ Public Class SlotTests
             app.Ui(Sub() app.Form.txt_TTS.Text = "cmd_bogus 1")
             app.Mouse(app.Form.txt_TTS, "MouseLeave")
             Assert.Equal("Unrecognized command ""cmd_bogus 1""", app.Message)
+
+            ' Two sentences due in the same tick: the first is said, the second is dropped.
+            Pribevel.Slots.WriteSlot(4, 1)
+            app.Ui(Sub() app.Form.txt_TTS.Text = "cmd_slot 3 text 5" & vbLf & "first" & vbLf & "cmd_slot 4 text 1" & vbLf & "second")
+            app.Mouse(app.Form.txt_TTS, "MouseLeave")
+            Assert.True(App.WaitFor(Function() app.Said.Contains("] first")))
+            Thread.Sleep(300)
+            Assert.Equal(0, Count(app.Said, "] second"))
         End Using
     End Sub
 

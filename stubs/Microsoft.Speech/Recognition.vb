@@ -61,6 +61,8 @@ Namespace Recognition
     End Class
 
     Public Class SpeechRecognitionEngine
+        Implements IDisposable
+
         Private Shared ReadOnly Recognizing As New List(Of SpeechRecognitionEngine)
         Private Shared Microphone As Thread
         Private ReadOnly _grammars As New List(Of Grammar)
@@ -115,6 +117,10 @@ Namespace Recognition
         End Sub
 
         Public Sub RecognizeAsyncStop()
+            RecognizeAsyncCancel()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
             RecognizeAsyncCancel()
         End Sub
 
