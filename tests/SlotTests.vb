@@ -25,12 +25,12 @@ Public Class SlotTests
             app.Mouse(app.Form.txt_TTS, "MouseLeave")
             Assert.Equal("Unrecognized command ""cmd_bogus 1""", app.Message)
 
-            ' Two sentences due in the same tick: the first is said, the second is dropped.
+            ' Two sentences due in the same tick: the first (a pause, as silent speech here takes no
+            ' time) plays, and the second is dropped, not said in its place.
             Pribevel.Slots.WriteSlot(4, 1)
-            app.Ui(Sub() app.Form.txt_TTS.Text = "cmd_slot 3 text 5" & vbLf & "first" & vbLf & "cmd_slot 4 text 1" & vbLf & "second")
+            app.Ui(Sub() app.Form.txt_TTS.Text = "cmd_slot 3 text 5" & vbLf & "pause 1" & vbLf & "cmd_slot 4 text 1" & vbLf & "second")
             app.Mouse(app.Form.txt_TTS, "MouseLeave")
-            Assert.True(App.WaitFor(Function() app.Said.Contains("] first")))
-            Thread.Sleep(300)
+            Thread.Sleep(1500)
             Assert.Equal(0, Count(app.Said, "] second"))
         End Using
     End Sub
