@@ -73,7 +73,7 @@ Public Class Form1
 
 #Region " Form Load Close and Resize "
 
-    Private Sub Form1_Load1(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Stops list and text box handlers from starting the recognizer or saving files while
         ' startup still sets the voice and loads data.
         EventsAreEnabled = False
@@ -712,7 +712,7 @@ Public Class Form1
     End Function
 
     Private Sub sre_SpeechRecognized(sender As Object, e As SpeechRecognizedEventArgs)
-        DecodeRecognizedWorld(e.Result)
+        DecodeRecognizedWord(e.Result)
     End Sub
 
     Private Sub ParseSrLines()
@@ -887,7 +887,7 @@ Public Class Form1
 
 #Region " Decode Recognized Word "
 
-    Private Sub DecodeRecognizedWorld(result As RecognitionResult)
+    Private Sub DecodeRecognizedWord(result As RecognitionResult)
         ' If confidence level is not good, exit
         If result.Confidence < Confidence Then Exit Sub
 
