@@ -188,14 +188,12 @@ Public Class Form1
         Running = False
         UpdateRunStatus()
 
-        Dim Speech As String = "Please install the Speech Platform Runtime (32 or 64 bit)" & vbCrLf & _
-                               "and the preferred languages TTS and SR voices"
-        MessageBox.Show(Speech, "LanvaFen IN-OUT", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show("Please install the Speech Platform Runtime (32 or 64 bit)" & vbCrLf & _
+                        "and the preferred languages TTS and SR voices", "LanvaFen IN-OUT", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         ' The Installers folder is relative to the working directory. End then terminates the
         ' process, so startup never continues past a failed engine.
-        Dim SPath As String = ".\Installers"
-        System.Diagnostics.Process.Start(SPath)
+        System.Diagnostics.Process.Start(".\Installers")
         End
     End Sub
 
@@ -331,10 +329,8 @@ Public Class Form1
     '---------------------------------------------------------------
     'TTS Voices list
     Friend Function GetVoiceIndex() As Integer
-        Dim index As Integer
         ' Requires at least one selected item.
-        index = list_TTSVoices.SelectedIndices(0)
-        Return index
+        Return list_TTSVoices.SelectedIndices(0)
     End Function
 
     Friend Sub SetVoiceIndex(ByVal index As Integer)
@@ -355,14 +351,14 @@ Public Class Form1
 
 #Region " TTS Speak and Play "
 
-    Public Sub Speak(ByVal [text] As String)
+    Public Sub Speak(ByVal text As String)
         ' A call that arrives while speech is playing is dropped, not queued. The check is made
         ' here, on the UI thread, so TextToSpeech is not replaced while it is being spoken.
         If PlayerIsPlaying Then
             Exit Sub
         End If
         PlayerIsPlaying = True
-        TextToSpeech = [text]
+        TextToSpeech = text
         PlayThread = New Thread(New ThreadStart(AddressOf PlayThreadFunction))
         PlayThread.Start()
     End Sub
@@ -553,18 +549,17 @@ Public Class Form1
 
     Private Sub TestSlotsForTTS()
         For i As Integer = 0 To TTS_Sentences.Length - 1
-            Dim index As Integer = i                                                    'Convert i to 'index'  (not to lose i if parallel for is used)
             ' Test if Slot has changed:
-            If Pribevel.Slots.ReadSlot_NoNan(TTS_Sentences(index).slot) = TTS_Sentences(index).textindex Then
-                ' Speak text only if TTS_Sentences(index).ready is true (avoid repetition)
-                If TTS_Sentences(index).ready Then
-                    TTS_Sentences(index).ready = False
-                    _tts.Rate = TTS_Sentences(index).speed
-                    Speak(TTS_Sentences(index).text)
+            If Pribevel.Slots.ReadSlot_NoNan(TTS_Sentences(i).slot) = TTS_Sentences(i).textindex Then
+                ' Speak text only if TTS_Sentences(i).ready is true (avoid repetition)
+                If TTS_Sentences(i).ready Then
+                    TTS_Sentences(i).ready = False
+                    _tts.Rate = TTS_Sentences(i).speed
+                    Speak(TTS_Sentences(i).text)
                 End If
             Else
-                ' If the slot has changed then:   TTS_Sentences(index).ready = True
-                TTS_Sentences(index).ready = True
+                ' If the slot has changed then:   TTS_Sentences(i).ready = True
+                TTS_Sentences(i).ready = True
             End If
         Next
 
@@ -705,9 +700,7 @@ Public Class Form1
         End While
 
         ' Remove leading and trailing spaces
-        Dim r As String = s.Trim
-
-        Return r
+        Return s.Trim
 
     End Function
 
@@ -735,8 +728,7 @@ Public Class Form1
             Line = ReplaceMultipleSpacesAndTrim(Line)
 
             'Skip comments, strings lines special symbols
-            Dim li As String = Line.Trim
-            If li.StartsWith("-") Or li.StartsWith("'") Or li.StartsWith("//") Then Continue For
+            If Line.StartsWith("-") Or Line.StartsWith("'") Or Line.StartsWith("//") Then Continue For
 
             'If there is something
             If Line <> "" Then
@@ -847,8 +839,7 @@ Public Class Form1
             If i = 1 And sa(1) = "=" Then Continue For
             s = s & sa(i) & " "
         Next
-        s = s.Trim
-        Return s
+        Return s.Trim
     End Function
 
 #End Region

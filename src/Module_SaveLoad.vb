@@ -39,9 +39,9 @@ Module Module_SaveLoad
             .SplitContainer1.SplitterDistance = Setting("Splitter1", .SplitContainer1.SplitterDistance)
             .SplitContainer2.SplitterDistance = Setting("Splitter2", .SplitContainer2.SplitterDistance)
             .SetVoiceIndex(Setting("Voice", 0))
-            .SayType = CInt(Setting("SayType", CInt(.SayType)))
-            .Running = CBool(Setting("Running", .Running))
-            .StopRecognition = CBool(Setting("StopRecognition", .StopRecognition))
+            .SayType = Setting("SayType", CInt(.SayType))
+            .Running = Setting("Running", .Running)
+            .StopRecognition = Setting("StopRecognition", .StopRecognition)
         End With
         RecogTextFile = Setting("RecogTextFile", RecogTextFile)
         SpeechTextFile = Setting("SpeechTextFile", SpeechTextFile)
