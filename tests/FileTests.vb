@@ -1,6 +1,5 @@
 ''' <summary>
-''' The word and speech files, their editing, the load and loadtts words and the settings (jobs 4, 5,
-''' 7, 8, 10, 11 and 19).
+''' The word and speech files, their editing, the load and loadtts words and the settings.
 ''' </summary>
 Public Class FileTests
 

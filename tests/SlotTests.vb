@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The slots: slot speech, recognized words writing values, the cmd_ lines of the word list and the
-''' run slot (jobs 6, 9, 12 and 15).
+''' run slot.
 ''' </summary>
 Public Class SlotTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The window, its voice list and its buttons (jobs 1, 2, 3, 13, 14, 16, 17 and 18).
+''' The window, its voice list and its buttons.
 ''' </summary>
 Public Class WindowTests
 
