@@ -587,11 +587,9 @@ Public Class Form1
             SaveRecogFile()
             ParseSrLines()
             SRTextChanged = False
+            StartSREngine()
             If SayType >= SayTypes.SayOneWord Then
-                StartSREngine()
                 SayValidWords()
-            Else
-                StartSREngine()
             End If
         Else
             StartSREngine()
